@@ -7,6 +7,7 @@ Imports LFSO92Lib
 ''' </summary>
 <System.Runtime.InteropServices.ProgId("LFSOFolderBrowser92.LFFolderBrowserCtrl"), System.Runtime.InteropServices.Guid("c3a1629e-8ff0-48b0-a254-bb0fd505f519")> Public Class LFFolderBrowserCtrl
     Inherits System.Windows.Forms.UserControl
+    Implements IObjectSafety
 
     <System.Diagnostics.DebuggerNonUserCode()> Public Sub New()
         MyBase.New()
@@ -23,7 +24,7 @@ Imports LFSO92Lib
     ''' A zero riid leaves pdwEnabledOptions untouched. Support is always reported as 3, meaning
     ''' both the caller bit (1) and the data bit (2).
     ''' </summary>
-    Private Sub IObjectSafety_GetInterfaceSafetyOptions(ByVal riid As Integer, ByRef pdwSupportedOptions As Integer, ByRef pdwEnabledOptions As Integer)
+    Private Sub IObjectSafety_GetInterfaceSafetyOptions(ByVal riid As Integer, ByRef pdwSupportedOptions As Integer, ByRef pdwEnabledOptions As Integer) Implements IObjectSafety.GetInterfaceSafetyOptions
             Dim strGUID As String
 
             pdwSupportedOptions = 3
@@ -47,7 +48,7 @@ Imports LFSO92Lib
     ''' Each group of interfaces accepts only its own option bit, 1 or 2. Any other combination
     ''' fails, as does a bit the matching flag does not allow.
     ''' </summary>
-    Private Sub IObjectSafety_SetInterfaceSafetyOptions(ByVal riid As Integer, ByVal dwOptionsSetMask As Integer, ByVal dwEnabledOptions As Integer)
+    Private Sub IObjectSafety_SetInterfaceSafetyOptions(ByVal riid As Integer, ByVal dwOptionsSetMask As Integer, ByVal dwEnabledOptions As Integer) Implements IObjectSafety.SetInterfaceSafetyOptions
             Dim strGUID As String
 
             If riid Then
@@ -78,8 +79,12 @@ Imports LFSO92Lib
 
         udtGUID = New basSafeCtl.udtGUID
         udtGUID.Initialize()
+        udtGUID.Data1 = Marshal.ReadInt32(New IntPtr(riid))
+        udtGUID.Data2 = Marshal.ReadInt16(New IntPtr(riid), 4)
+        udtGUID.Data3 = Marshal.ReadInt16(New IntPtr(riid), 6)
+        Marshal.Copy(New IntPtr(riid + 8), udtGUID.Data4, 0, 8)
 
-        GetIID = ""
+        GetIID = New Guid(udtGUID.Data1, udtGUID.Data2, udtGUID.Data3, udtGUID.Data4).ToString("B").ToUpper()
 
     End Function
 
