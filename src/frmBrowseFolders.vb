@@ -267,7 +267,7 @@ Friend Class frmBrowseFolders
                                 ' remain beside the real folders.
                                 If nodX.GetNodeCount(False) = 1 Then
                                     If CDbl(nodX.FirstNode.Tag) = 0 Then
-                                        tvwFolders.Nodes.Remove(nodX.FirstNode)
+                                        nodX.Nodes.Remove(nodX.FirstNode)
                                     End If
                                 End If
                                 GetSubFolders(nodX, False)
@@ -532,7 +532,7 @@ GetSubFolders_Err:
         ' Already loaded nodes are not listed again.
         If nodeTemp2.GetNodeCount(False) = 1 Then
             If CInt(nodeTemp2.FirstNode.Tag) = 0 Then
-                tvwFolders.Nodes.Remove(nodeTemp2.FirstNode)
+                nodeTemp2.Nodes.Remove(nodeTemp2.FirstNode)
                 GetSubFolders(nodeTemp2, False)
             End If
         End If
