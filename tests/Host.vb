@@ -41,6 +41,16 @@ Friend Module Host
     End Function
 
     ''' <summary>
+    ''' Signs in to the sample database as a host does and returns it.
+    ''' </summary>
+    Public Function SignIn(ByVal user As String, ByVal password As String) As LFDatabase
+        Dim database As LFDatabase = New LFApplication().GetAllDatabases(False).First(Function(d) d.Name = "SAMPLE")
+        Dim connection As New LFConnection With {.UserName = user, .Password = password}
+        connection.Create(database)
+        Return database
+    End Function
+
+    ''' <summary>
     ''' A new control on a new sample repository, signed in as admin, in English, with no initial
     ''' path: the settings are shared by every control, so each test sets them all.
     ''' </summary>

@@ -28,9 +28,8 @@ Public Class JobTests
     <Fact>
     Public Sub AHandedInDatabaseIsUsedAndStaysSignedIn()
         UseRepository(Sample())
-        Dim database As LFDatabase = New LFApplication().GetAllDatabases(False).First(Function(d) d.Name = "SAMPLE")
-        Dim connection As New LFConnection With {.UserName = "guest", .Password = "guest"}
-        connection.Create(database)
+        Dim database As LFDatabase = SignIn("guest", "guest")
+        Dim connection As LFConnection = database.CurrentConnection
         Dim control As New LFFolderBrowserCtrl
         control.UserName = "nobody"
         control.InitialPath = ""
@@ -53,11 +52,14 @@ Public Class JobTests
     <InlineData("\Plans shortcut\Drafts", "Plans shortcut\Drafts")>
     Public Sub InitialPathSelectsTheDeepestMatch(ByVal initialPath As String, ByVal expected As String)
         Dim selected As String = Nothing
-        Dim expanded As Boolean
+        Dim expanded As Boolean = True
         Browse(NewControl(initialPath), Sub(f)
                                             Dim node As TreeNode = CType(f, frmBrowseFolders).tvwFolders.SelectedNode
                                             selected = node.FullPath
-                                            expanded = node.Parent.IsExpanded AndAlso node.Parent.Parent Is Nothing OrElse node.Parent.Parent.IsExpanded
+                                            Do While node.Parent IsNot Nothing
+                                                node = node.Parent
+                                                expanded = expanded AndAlso node.IsExpanded
+                                            Loop
                                         End Sub)
         Assert.Equal("Sample Repository\" & expected, selected)
         Assert.True(expanded)
@@ -136,8 +138,7 @@ Public Class JobTests
                             f.SetBounds(30, 40, 600, 450)
                             saved = f.Bounds
                         End Sub)
-        Dim repository As String = Environment.GetEnvironmentVariable("LFSO92_REPOSITORY")
-        Dim stored As String = XDocument.Load(repository & ".attributes").Descendants("attribute").Single().@value
+        Dim stored As String = SignIn("admin", "secret").GetTrusteeAttributesBySidEx("admin", AttributeName, 1000).GetAttribute(AttributeName)
         Assert.Equal(saved.Left & "," & saved.Top & "," & saved.Right & "," & saved.Bottom, stored)
 
         Dim reopened As Size
