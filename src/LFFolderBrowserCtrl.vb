@@ -79,10 +79,11 @@ Imports LFSO92Lib
 
         udtGUID = New basSafeCtl.udtGUID
         udtGUID.Initialize()
-        udtGUID.Data1 = Marshal.ReadInt32(New IntPtr(riid))
-        udtGUID.Data2 = Marshal.ReadInt16(New IntPtr(riid), 4)
-        udtGUID.Data3 = Marshal.ReadInt16(New IntPtr(riid), 6)
-        Marshal.Copy(New IntPtr(riid + 8), udtGUID.Data4, 0, 8)
+        Dim pIID As New IntPtr(riid)
+        udtGUID.Data1 = Marshal.ReadInt32(pIID)
+        udtGUID.Data2 = Marshal.ReadInt16(pIID, 4)
+        udtGUID.Data3 = Marshal.ReadInt16(pIID, 6)
+        Marshal.Copy(IntPtr.Add(pIID, 8), udtGUID.Data4, 0, 8)
 
         GetIID = New Guid(udtGUID.Data1, udtGUID.Data2, udtGUID.Data3, udtGUID.Data4).ToString("B").ToUpper()
 
