@@ -35,7 +35,6 @@ Public Class LFFolder
     ''' The children that pass the params, in name order, with the first rowsToLoad rows loaded.
     ''' </summary>
     Public Function GetEntryListing(ByVal params As LFEntryListingParams, ByVal rowsToLoad As Integer) As ILFEntryListing
-        database.CheckConnected()
         Dim rows As List(Of XElement) = element.Elements().Where(Function(e) _
             (e.Name = "folder" AndAlso (params.TocTypeFilter And Entry_Filter.TOC_TYPE_FOLDER) <> 0) OrElse
             (e.Name = "shortcut" AndAlso params.IncludeShortcuts)).OrderBy(Function(e) e.@name, StringComparer.OrdinalIgnoreCase).ToList()
