@@ -501,19 +501,19 @@ GetSubFolders_Err:
     Private Sub frmBrowseFolders_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
         ' Resource keys are the language code plus the id, for example "deu" + "str101".
-        Text = My.Resources.ResourceManager.GetString(Language + "str101")
+        Text = My.Resources.ResourceManager.GetString(Language + "str105")
         Label1.Text = My.Resources.ResourceManager.GetString(Language + "str103")
         cmdOK.Text = My.Resources.ResourceManager.GetString(Language + "str104")
-        cmdCancel.Text = My.Resources.ResourceManager.GetString(Language + "str105")
+        cmdCancel.Text = My.Resources.ResourceManager.GetString(Language + "str101")
 
         ' A missing string compares equal to "". If any of the four is missing, all four fall back
         ' together to the unprefixed keys, so the labels never mix languages.
         If Text = "" Or Label1.Text = "" Or cmdOK.Text = "" Or cmdCancel.Text = "" Then
             Language = Nothing
-            Text = My.Resources.ResourceManager.GetString("str101")
+            Text = My.Resources.ResourceManager.GetString("str105")
             Label1.Text = My.Resources.ResourceManager.GetString("str103")
             cmdOK.Text = My.Resources.ResourceManager.GetString("str104")
-            cmdCancel.Text = My.Resources.ResourceManager.GetString("str105")
+            cmdCancel.Text = My.Resources.ResourceManager.GetString("str101")
         End If
     End Sub
 

@@ -111,18 +111,18 @@ Public Class JobTests
     ''' the form right to left.
     ''' </summary>
     <Theory>
-    <InlineData("DE-de", "Abbrechen", "Ordner in dem angegebenen Pfad anzeigen", False)>
-    <InlineData("ja", "Avbryt", "Visa mappar som börjar med din inloggningssökväg", False)>
-    <InlineData("ar-SA", "خیار", "تعرض الفولدر باسم المستخدم الحالي", True)>
-    Public Sub TheDialogSpeaksTheLanguageAsked(ByVal language As String, ByVal title As String, ByVal label As String, ByVal expectRightToLeft As Boolean)
+    <InlineData("DE-de", "Bitte wählen Sie einen Ordner aus oder beenden Sie die Auswahl über 'Abbrechen'.", "Abbrechen", "Ordner in dem angegebenen Pfad anzeigen", False)>
+    <InlineData("ja", "Vänligen välj en mapp eller klicka på 'avbryt'", "Avbryt", "Visa mappar som börjar med din inloggningssökväg", False)>
+    <InlineData("ar-SA", "اختر فولدرًا أو اضغط [إلغاء] للإغلاق بدون اختيار", "خیار", "تعرض الفولدر باسم المستخدم الحالي", True)>
+    Public Sub TheDialogSpeaksTheLanguageAsked(ByVal language As String, ByVal title As String, ByVal cancel As String, ByVal label As String, ByVal expectRightToLeft As Boolean)
         Dim shown As String() = Nothing
         Dim isRightToLeft As Boolean
         Browse(NewControl(language:=language), Sub(f)
                                                    Dim dialog As frmBrowseFolders = f
-                                                   shown = {dialog.Text, dialog.Label1.Text}
+                                                   shown = {dialog.Text, dialog.cmdCancel.Text, dialog.Label1.Text}
                                                    isRightToLeft = dialog.RightToLeft = RightToLeft.Yes
                                                End Sub)
-        Assert.Equal({title, label}, shown)
+        Assert.Equal({title, cancel, label}, shown)
         Assert.Equal(expectRightToLeft, isRightToLeft)
     End Sub
 
