@@ -172,6 +172,8 @@ Public Class IconGenerator
         attr.SetColorMatrix(MakeColorMatrix(color))
         Dim r As New Rectangle(0, 0, cx, cy)
         g.DrawImage(input, r, 0, 0, cx, cy, GraphicsUnit.Pixel, attr)
+        g.Dispose()
+        attr.Dispose()
         Return bitmap
     End Function
 
@@ -212,6 +214,7 @@ Public Class IconGenerator
 
         Dim ox As Integer = overlay.Width
         Dim oy As Integer = overlay.Height
+        Dim original As Bitmap = overlay
 
         ' An overlay sharing either dimension with the icon is halved. A 16x16 overlay on a
         ' 16x16 icon becomes 8x8 at (0,8), bottom-left. VB rounds 7.5 to 8 when assigning to
@@ -229,6 +232,9 @@ Public Class IconGenerator
 
         Dim r As New Rectangle(0, iy - oy, ox, oy)
         g.DrawImage(overlay, r, 0, 0, ox, oy, GraphicsUnit.Pixel)
+        g.Dispose()
+        ' Only the halved copy made here is freed; the overlay handed in serves the next icon.
+        If overlay IsNot original Then overlay.Dispose()
 
         Return bitmap
     End Function

@@ -178,8 +178,8 @@ Imports LFSO92Lib
             LFApp = New LFSO92Lib.LFApplication
             For Each thisdatabase In LFApp.GetAllDatabases(False)
                 If thisdatabase.Name = gstrDatabase Then
+                    currentConnection.Create(thisdatabase)
                     gLFDatabase = thisdatabase
-                    currentConnection.Create(gLFDatabase)
                     bfound = True
                     Exit For
                 End If
@@ -189,8 +189,8 @@ Imports LFSO92Lib
             If bfound = False Then
                 For Each thisdatabase In LFApp.GetAllDatabases(True)
                     If thisdatabase.Name = gstrDatabase Then
+                        currentConnection.Create(thisdatabase)
                         gLFDatabase = thisdatabase
-                        currentConnection.Create(gLFDatabase)
                         bfound = True
                         Exit For
                     End If
@@ -208,7 +208,8 @@ Imports LFSO92Lib
         ' sets nothing, the method returns Nothing.
         gstrSelFolder = Nothing
         ' This overwrites the shared Database and UserName values, so reading those properties
-        ' afterwards gives the display name and the connection's user.
+        ' afterwards gives the display name and the connection's user. A call that signed in
+        ' itself puts the database's name back when it ends.
         gstrDatabase = gLFDatabase.Name
         gstrUserName = CType(gLFDatabase.CurrentConnection, LFConnection).UserName
         ' If reading the options fails, the step is skipped and the plain database name is kept.
@@ -226,11 +227,14 @@ Imports LFSO92Lib
         mybrowser.RightToLeft = Me.RightToLeft
         mybrowser.InitializeTree()
         mybrowser.ShowDialog()
+        mybrowser.Dispose()
 
         ' The connection is terminated only when this call created it. A database supplied by the
-        ' host keeps its own connection.
+        ' host keeps its own connection. The next call then signs in again by the database's name.
         If bfound And Not currentConnection Is Nothing Then
             currentConnection.Terminate()
+            gstrDatabase = gLFDatabase.Name
+            gLFDatabase = Nothing
         End If
 
         DisplayFolderBrowser = gstrSelFolder

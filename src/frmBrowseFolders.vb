@@ -324,7 +324,7 @@ Friend Class frmBrowseFolders
                     nOldWidth = Math.Max(nOldWidth, 100)
                     nOldHeight = Math.Max(nOldHeight, 100)
                     Me.SetBounds(nOldLeft, nOldTop, nOldWidth, nOldHeight)
-                    Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
+                    Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
                 End If
             End If
             On Error GoTo 0

@@ -6,8 +6,9 @@ Public Class JobTests
     Public Sub SignInAndChooseReturnsTheDisplayNameAndPath()
         Dim control As LFFolderBrowserCtrl = NewControl()
         Assert.Equal("Sample Repository\Projects", Choose(control, "Projects"))
-        Assert.Equal("Sample Repository", control.Database)
+        Assert.Equal("SAMPLE", control.Database)
         Assert.Equal("admin", control.UserName)
+        Assert.Equal("Sample Repository\Contracts", Choose(control, "Contracts"))
     End Sub
 
     <Fact>
@@ -160,5 +161,7 @@ Public Class JobTests
         Dim control As LFFolderBrowserCtrl = NewControl()
         control.Password = "wrong"
         Assert.Throws(Of Runtime.InteropServices.COMException)(Function() control.DisplayFolderBrowser())
+        control.Password = "secret"
+        Assert.Equal("Sample Repository\Projects", Choose(control, "Projects"))
     End Sub
 End Class
