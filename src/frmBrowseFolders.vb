@@ -188,13 +188,12 @@ Friend Class frmBrowseFolders
             imlSmallDynamicIcons.Images.Add(strImageKey, imlSmallStaticIcons.Images.Item(strImageKey))
         Next
 
-        Dim strDatabase As String = gstrDatabase
         tvwFolders.ImageList = imlSmallDynamicIcons
 
         ' Tag "1" is passed to GetEntryByID as the entry ID of the top node.
         Dim strKey As String = "1"
         With tvwFolders
-            Dim nodX As TreeNode = .Nodes.Add(strKey, strDatabase, ICON_CLOSEDFOLDER, ICON_OPENFOLDER)
+            Dim nodX As TreeNode = .Nodes.Add(strKey, gstrDatabase, ICON_CLOSEDFOLDER, ICON_OPENFOLDER)
             .SelectedNode = nodX
             .ShowRootLines = True
             .PathSeparator = "\"
@@ -294,9 +293,9 @@ Friend Class frmBrowseFolders
         End With
 
         Dim strKeyWindowPos As String = "[Settings]LFSOFolderBrowserPos"
-        Dim gTagAttributes As LFSO92Lib.ILFTrusteeAttributes = gLFDatabase.GetTrusteeAttributesBySidEx(gLFDatabase.CurrentConnection.SID, strKeyWindowPos, 10000)
+        Dim pAttr As LFSO92Lib.ILFTrusteeAttributes = gLFDatabase.GetTrusteeAttributesBySidEx(gLFDatabase.CurrentConnection.SID, strKeyWindowPos, 10000)
 
-        If Not gTagAttributes Is Nothing Then
+        If Not pAttr Is Nothing Then
             'if any error reading values skip reading in the values
             On Error Resume Next
             Dim old_pos() As String
@@ -307,9 +306,9 @@ Friend Class frmBrowseFolders
             Dim nOldLeft As Integer
             Dim nOldTop As Integer
 
-            If gTagAttributes.HasAttribute(strKeyWindowPos) Then
-                loc = gTagAttributes.GetAttribute(strKeyWindowPos)
-                old_pos = loc.Split(CType(",", Char))
+            If pAttr.HasAttribute(strKeyWindowPos) Then
+                loc = pAttr.GetAttribute(strKeyWindowPos)
+                old_pos = loc.Split(","c)
                 If old_pos.Length = 4 Then
                     nOldLeft = old_pos(0)
                     nOldTop = old_pos(1)
@@ -353,7 +352,7 @@ Init_Err:
             Me.Cursor = Cursors.WaitCursor
         End If
 
-        Dim strIndex As Integer
+        Dim nRow As Integer
 
         Dim pLFEntry As LFSO92Lib.ILFEntry = gLFDatabase.GetEntryByID(ParentNode.Tag)
 
@@ -376,30 +375,30 @@ Init_Err:
 
         Dim pEntryListing As ILFEntryListing = pFolder.GetEntryListing(pEntryListingParams, 500)
 
-        Dim strFlags As Integer
+        Dim nFlags As Integer
         Dim strNodeTag As String
         Dim nodX As TreeNode
         Dim bIsShortcut As Boolean
-        Dim bAddExpandNode As Boolean
+        Dim bHasColor As Boolean
 
         ' Rows are 1-based. Every 500th row asks for another block of 500 starting at that row,
-        ' matching the 500 requested at 487.
-        For strIndex = 1 To pEntryListing.RowCount
-            If strIndex Mod 500 = 0 Then
-                pEntryListing.PreloadData(strIndex, 500)
+        ' matching the 500 that GetEntryListing loads first.
+        For nRow = 1 To pEntryListing.RowCount
+            If nRow Mod 500 = 0 Then
+                pEntryListing.PreloadData(nRow, 500)
             End If
-            bIsShortcut = (Not IsDBNull(pEntryListing.DatumByColType(strIndex, Column_Type.FLAG_COL_SHORTCUT)))
-            strFlags = pEntryListing.DatumByColType(strIndex, Column_Type.FLAG_COL_TYPE)
+            bIsShortcut = (Not IsDBNull(pEntryListing.DatumByColType(nRow, Column_Type.FLAG_COL_SHORTCUT)))
+            nFlags = pEntryListing.DatumByColType(nRow, Column_Type.FLAG_COL_TYPE)
 
-            Dim iconName As IconGenerator.IconEntryType
+            Dim iconType As IconGenerator.IconEntryType
             ' Bit 64 is tested first, so an entry with both 64 and 128 shows as a record folder.
-            If ((strFlags And 64) = 64) Then
-                iconName = IconGenerator.IconEntryType.RecordFolder
+            If ((nFlags And 64) = 64) Then
+                iconType = IconGenerator.IconEntryType.RecordFolder
             Else
-                If ((strFlags And 128) = 128) Then
-                    iconName = IconGenerator.IconEntryType.RecordSeries
+                If ((nFlags And 128) = 128) Then
+                    iconType = IconGenerator.IconEntryType.RecordSeries
                 Else
-                    iconName = IconGenerator.IconEntryType.Folder
+                    iconType = IconGenerator.IconEntryType.Folder
                 End If
             End If
 
@@ -410,24 +409,23 @@ Init_Err:
 
             Dim iconColor As Color = Color.Black
 
-            ' bAddExpandNode here only means the colour is present and non-zero. A null or 0
-            ' colour keeps the icon black.
-            bAddExpandNode = (Not IsDBNull(pEntryListing.DatumByColType(strIndex, Column_Type.FLAG_COL_COLOR)))
+            ' A null or 0 colour keeps the icon black.
+            bHasColor = (Not IsDBNull(pEntryListing.DatumByColType(nRow, Column_Type.FLAG_COL_COLOR)))
 
-            If (bAddExpandNode) Then
-                Dim nFolderColor As Int32 = pEntryListing.DatumByColType(strIndex, Column_Type.FLAG_COL_COLOR)
-                bAddExpandNode = (nFolderColor <> 0)
-                If (bAddExpandNode) Then
+            If (bHasColor) Then
+                Dim nFolderColor As Int32 = pEntryListing.DatumByColType(nRow, Column_Type.FLAG_COL_COLOR)
+                bHasColor = (nFolderColor <> 0)
+                If (bHasColor) Then
                     iconColor = ColorTranslator.FromWin32(nFolderColor)
                 End If
             End If
 
-            Dim closedIndex As Integer = iconGen.GetNearestIconIndex(iconName, IconGenerator.IconNodeState.Closed, iconColor, iconOverlay)
-            Dim openIndex As Integer = iconGen.GetNearestIconIndex(iconName, IconGenerator.IconNodeState.Opened, iconColor, iconOverlay)
+            Dim closedIndex As Integer = iconGen.GetNearestIconIndex(iconType, IconGenerator.IconNodeState.Closed, iconColor, iconOverlay)
+            Dim openIndex As Integer = iconGen.GetNearestIconIndex(iconType, IconGenerator.IconNodeState.Opened, iconColor, iconOverlay)
 
-            Dim strEntryName As String = pEntryListing.DatumByColTypeAsString(strIndex, Column_Type.FLAG_COL_NAME)
+            Dim strEntryName As String = pEntryListing.DatumByColTypeAsString(nRow, Column_Type.FLAG_COL_NAME)
 
-            strNodeTag = pEntryListing.DatumByColType(strIndex, Column_Type.FLAG_COL_ENTRY_NUM).ToString()
+            strNodeTag = pEntryListing.DatumByColType(nRow, Column_Type.FLAG_COL_ENTRY_NUM).ToString()
 
             ' The entry number is both the node key and the Tag that later lookups pass to
             ' GetEntryByID.
@@ -441,11 +439,11 @@ Init_Err:
                 'don't check for sub folder on shortcuts for performance reasons,
                 'or for known leaf nodes
                 If (Not bIsShortcut) Then
-                    If pEntryListing.DatumByColType(strIndex, Column_Type.FLAG_COL_HAS_CHILDREN) Then
+                    If pEntryListing.DatumByColType(nRow, Column_Type.FLAG_COL_HAS_CHILDREN) Then
                         ' The placeholder's Tag "0" is what BeforeExpand and the initial-path walk
                         ' test to recognise it.
                         Dim expandNode As TreeNode = nodX.Nodes.Add("", "", ICON_CLOSEDFOLDER)
-                        expandNode.Tag = CStr(0)
+                        expandNode.Tag = "0"
                         expandNode.Collapse()
                     End If
                 End If
@@ -453,7 +451,7 @@ Init_Err:
 
             nodX.Collapse()
 
-        Next strIndex
+        Next nRow
         pEntryListing.Dispose()
         If (bResetCursor) Then
             Cursor = System.Windows.Forms.Cursors.Default
@@ -519,8 +517,7 @@ GetSubFolders_Err:
 
     Private Sub tvwFolders_BeforeExpand(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.TreeViewCancelEventArgs) Handles tvwFolders.BeforeExpand
         Dim bResetCursor As Boolean
-        Dim nodeTemp As TreeNode
-        Dim nodeTemp2 As TreeNode = eventArgs.Node
+        Dim nodeExpanding As TreeNode = eventArgs.Node
         On Error GoTo tv_Err
 
         If Me.Cursor <> System.Windows.Forms.Cursors.WaitCursor Then
@@ -530,18 +527,17 @@ GetSubFolders_Err:
 
         ' A single child tagged 0 is the placeholder and is replaced by the real subfolders.
         ' Already loaded nodes are not listed again.
-        If nodeTemp2.GetNodeCount(False) = 1 Then
-            If CInt(nodeTemp2.FirstNode.Tag) = 0 Then
-                nodeTemp2.Nodes.Remove(nodeTemp2.FirstNode)
-                GetSubFolders(nodeTemp2, False)
+        If nodeExpanding.GetNodeCount(False) = 1 Then
+            If CInt(nodeExpanding.FirstNode.Tag) = 0 Then
+                nodeExpanding.Nodes.Remove(nodeExpanding.FirstNode)
+                GetSubFolders(nodeExpanding, False)
             End If
         End If
 
-        If nodeTemp2.GetNodeCount(False) > 0 Then
+        If nodeExpanding.GetNodeCount(False) > 0 Then
             ' This lets the newly added nodes paint before the cursor is restored.
             Application.DoEvents()
         End If
-        nodeTemp = nodeTemp2.FirstNode
         tvwFolders.Refresh()
         If bResetCursor Then
             Me.Cursor = Cursors.Default
