@@ -77,12 +77,9 @@ Public Class IconGenerator
         ' the formula in GetNearestIconIndex relies on.
         For Each ol As Object In [Enum].GetValues(GetType(IconOverlays))
             For Each c As Color In colors.Keys
-                Dim k1 As String = c.R.ToString("X2")
-                Dim k2 As String = c.G.ToString("X2")
-                Dim k3 As String = c.B.ToString("X2")
                 ' Six hex digits with alpha dropped, e.g. Color.Red gives "FF0000", so a key
                 ' reads "Folder.Closed.FF0000.None".
-                Dim colorKey As String = k1 + k2 + k3
+                Dim colorKey As String = c.R.ToString("X2") + c.G.ToString("X2") + c.B.ToString("X2")
                 For Each ns As Object In [Enum].GetValues(GetType(IconNodeState))
                     For Each et As Object In [Enum].GetValues(GetType(IconEntryType))
                         Dim key As String = String.Format("{0}.{1}.{2}.{3}", et.ToString, ns.ToString, colorKey, ol.ToString)
@@ -99,9 +96,9 @@ Public Class IconGenerator
     End Sub
 
     Public Function GetNearestIconIndex(ByVal entryType As IconEntryType, ByVal nodeState As IconNodeState, ByVal color As Color, ByVal overlay As IconOverlays) As Integer
-        Dim sl As Integer = [Enum].GetValues(GetType(IconEntryType)).Length
-        Dim ss As Integer = [Enum].GetValues(GetType(IconNodeState)).Length
-        Dim ls As Integer = colors.Count
+        Dim typeCount As Integer = [Enum].GetValues(GetType(IconEntryType)).Length
+        Dim stateCount As Integer = [Enum].GetValues(GetType(IconNodeState)).Length
+        Dim colorCount As Integer = colors.Count
 
         Dim offsetType As Integer = Convert.ToInt32(entryType)
         Dim offsetState As Integer = Convert.ToInt32(nodeState)
@@ -110,7 +107,7 @@ Public Class IconGenerator
 
         ' Mixed-radix index matching the loop nesting. With 3 types, 2 states and 4 colours,
         ' Shortcut (1), colour 2, Opened (1) and RecordFolder (2) give ((1*4+2)*2+1)*3+2 = 41.
-        Dim offsetIcon As Integer = ((((offsetOverlay * ls) + offsetColor) * ss) + offsetState) * sl + offsetType
+        Dim offsetIcon As Integer = ((((offsetOverlay * colorCount) + offsetColor) * stateCount) + offsetState) * typeCount + offsetType
 
         Return baseIndex + offsetIcon
     End Function

@@ -136,10 +136,7 @@ Imports LFSO92Lib
     ''' </summary>
     Public WriteOnly Property Language() As Object
         Set(ByVal Value As Object)
-            Dim s As String
-            s = CStr(Value)
-            s = s.ToLower()
-            gstrLanguage = s
+            gstrLanguage = CStr(Value).ToLower()
         End Set
     End Property
     Public Property ContainerWindowHandle() As Integer
