@@ -1,8 +1,6 @@
-Imports System.Runtime.InteropServices
-
 ''' <summary>
 ''' The control's answers to a scripting host that asks through IObjectSafety. riid is a 32-bit
-''' pointer, so each IID is placed in a page mapped below 4 GB.
+''' pointer, so each IID is placed in a page mapped below 2 GB.
 ''' </summary>
 Public Class ObjectSafetyTests
     <DllImport("libc")>
